@@ -1,3 +1,7 @@
+Imports System.IO
+Imports System.IO.Ports
+Imports System.Reflection
+Imports System.Windows.Forms
 Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -50,5 +54,72 @@ Public Class PortTests
             Assert.False(form.SerialPort1.IsOpen)
             Assert.Equal("CLOSED", form.Label1.Text)
         End Using
+    End Sub
+End Class
+
+Public Class ReceiveTests
+    <Fact>
+    Public Sub Byte1SwitchesLed1OnceAndAgainSwitchesItBack()
+        Using form As New Form1()
+            form.Show()
+            PortTests.OpenThroughStandIn(form)
+            Receive(form, 1)
+            Assert.Equal("an", form.led1.Text)
+            Assert.Equal("aus", form.led2.Text)
+            Receive(form, 1)
+            Assert.Equal("aus", form.led1.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Byte2SwitchesLed2AloneAndOtherBytesSwitchNothing()
+        Using form As New Form1()
+            form.Show()
+            PortTests.OpenThroughStandIn(form)
+            Receive(form, 2)
+            Assert.Equal("aus", form.led1.Text)
+            Assert.Equal("an", form.led2.Text)
+            Receive(form, 3)
+            Assert.Equal("aus", form.led1.Text)
+            Assert.Equal("an", form.led2.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NothingToReadStopsTimer1AndTheNextByteStartsItAgain()
+        Using form As New Form1()
+            form.Show()
+            PortTests.OpenThroughStandIn(form)
+            RaiseDataReceived(form.SerialPort1)
+            Assert.False(form.Timer1.Enabled)
+            Assert.Equal("aus", form.led1.Text)
+            Assert.Equal("aus", form.led2.Text)
+            Receive(form, 2)
+            Assert.True(form.Timer1.Enabled)
+            Assert.Equal("an", form.led2.Text)
+        End Using
+    End Sub
+
+    ' The device sends a byte through the stand-in (stubs/device), and the port reports it; then Timer1 ticks.
+    Private Shared Sub Receive(form As Form1, value As Byte)
+        Using device As New FileStream(Environment.GetEnvironmentVariable("STUB_DEVICE"), FileMode.Open, FileAccess.Write)
+            device.WriteByte(value)
+        End Using
+        RaiseDataReceived(form.SerialPort1)
+        Assert.Equal(value, form.EmpfangenText)
+        Dim deadline = DateTime.Now.AddSeconds(2)
+        Do While form.EmpfangenText <> 0 AndAlso DateTime.Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Assert.Equal(0, form.EmpfangenText)
+    End Sub
+
+    ' Mono's SerialPort raises no DataReceived on Linux, only its Windows back end does: this test's one
+    ' stand-in for what Mono lacks calls the port's internal OnDataReceived, which raises the event.
+    Private Shared Sub RaiseDataReceived(port As SerialPort)
+        Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim args = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), flags, Nothing, New Object() {SerialData.Chars}, Nothing)
+        GetType(SerialPort).GetMethod("OnDataReceived", flags, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing).Invoke(port, New Object() {args})
     End Sub
 End Class
