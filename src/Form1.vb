@@ -3,15 +3,23 @@ Public Class Form1
     Public EmpfangenText As Byte
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal ex As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
 
-        Timer1.Start()
         Try
+            Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Start))
             ' ReadByte waits up to ReadTimeout, 1000 ms, then throws TimeoutException. This
-            ' handler runs on a port thread, not the UI thread.
-            EmpfangenText = SerialPort1.ReadByte()
+            ' handler runs on a port thread, not the UI thread, so it hands each byte to the UI
+            ' thread, where a byte that the tick has not taken yet is shown first.
+            Do
+                Dim wert As Byte = SerialPort1.ReadByte()
+                Me.BeginInvoke(New MethodInvoker(Sub()
+                                                     If EmpfangenText <> 0 Then Timer1_Tick(Timer1, EventArgs.Empty)
+                                                     EmpfangenText = wert
+                                                 End Sub))
+            Loop While SerialPort1.BytesToRead > 0
         Catch ex1 As TimeoutException
-            ErrorProvider1.Clear()
-            Timer1.Stop()
-
+            Me.BeginInvoke(New MethodInvoker(AddressOf ErrorProvider1.Clear))
+            Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Stop))
+        Catch ex2 As InvalidOperationException
+            ' The port or the window was closed while the event was under way.
         End Try
 
     End Sub
@@ -20,9 +28,15 @@ Public Class Form1
     Private Sub open_button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles open_button.Click
 
         If SerialPort1.IsOpen = False Then
-
-            SerialPort1.Open()
-            Label1.Text = "OPEN"
+            Try
+                SerialPort1.Open()
+                Label1.Text = "OPEN"
+                ErrorProvider1.Clear()
+            Catch ex As IO.IOException
+                ErrorProvider1.SetError(open_button, ex.Message)
+            Catch ex As UnauthorizedAccessException
+                ErrorProvider1.SetError(open_button, ex.Message)
+            End Try
         Else
         End If
 
@@ -62,8 +76,7 @@ Public Class Form1
         Else
         End If
 
-        ' Reset after each tick so a received byte toggles its indicator only once. Two bytes
-        ' arriving between ticks count as one, because only the latest byte is kept.
+        ' Reset after each tick so a received byte toggles its indicator only once.
         EmpfangenText = 0
     End Sub
 End Class

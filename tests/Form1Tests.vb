@@ -53,6 +53,10 @@ Public Class PortTests
             form.close_button.PerformClick()
             Assert.False(form.SerialPort1.IsOpen)
             Assert.Equal("CLOSED", form.Label1.Text)
+            form.open_button.PerformClick()
+            form.close_button.PerformClick()
+            ReceiveTests.RaiseDataReceived(form.SerialPort1) ' an event that was under way when Close was clicked
+            Assert.Equal("CLOSED", form.Label1.Text)
         End Using
     End Sub
 End Class
@@ -68,6 +72,9 @@ Public Class ReceiveTests
             Assert.Equal("aus", form.led2.Text)
             Receive(form, 1)
             Assert.Equal("aus", form.led1.Text)
+            Receive(form, 1, 2)
+            Assert.Equal("an", form.led1.Text)
+            Assert.Equal("an", form.led2.Text)
         End Using
     End Sub
 
@@ -100,13 +107,12 @@ Public Class ReceiveTests
         End Using
     End Sub
 
-    ' The device sends a byte through the stand-in (stubs/device), and the port reports it; then Timer1 ticks.
-    Private Shared Sub Receive(form As Form1, value As Byte)
+    ' The device sends bytes at once through the stand-in (stubs/device), and the port reports them; then Timer1 ticks.
+    Private Shared Sub Receive(form As Form1, ParamArray values As Byte())
         Using device As New FileStream(Environment.GetEnvironmentVariable("STUB_DEVICE"), FileMode.Open, FileAccess.Write)
-            device.WriteByte(value)
+            device.Write(values, 0, values.Length)
         End Using
         RaiseDataReceived(form.SerialPort1)
-        Assert.Equal(value, form.EmpfangenText)
         Dim deadline = DateTime.Now.AddSeconds(2)
         Do While form.EmpfangenText <> 0 AndAlso DateTime.Now < deadline
             Application.DoEvents()
@@ -116,10 +122,27 @@ Public Class ReceiveTests
     End Sub
 
     ' Mono's SerialPort raises no DataReceived on Linux, only its Windows back end does: this test's one
-    ' stand-in for what Mono lacks calls the port's internal OnDataReceived, which raises the event.
-    Private Shared Sub RaiseDataReceived(port As SerialPort)
+    ' stand-in for what Mono lacks calls the port's internal OnDataReceived, which raises the event, on a
+    ' thread of its own as the port does, while this thread pumps the form's messages. No exception may leave
+    ' the handler.
+    Friend Shared Sub RaiseDataReceived(port As SerialPort)
         Dim flags = BindingFlags.Instance Or BindingFlags.NonPublic
         Dim args = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), flags, Nothing, New Object() {SerialData.Chars}, Nothing)
-        GetType(SerialPort).GetMethod("OnDataReceived", flags, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing).Invoke(port, New Object() {args})
+        Dim raise = GetType(SerialPort).GetMethod("OnDataReceived", flags, Nothing, New Type() {GetType(SerialDataReceivedEventArgs)}, Nothing)
+        Dim escaped As Exception = Nothing
+        Dim portThread As New Threading.Thread(Sub()
+                                                   Try
+                                                       raise.Invoke(port, New Object() {args})
+                                                   Catch e As TargetInvocationException
+                                                       escaped = e.InnerException
+                                                   End Try
+                                               End Sub)
+        portThread.Start()
+        Do While portThread.IsAlive
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Application.DoEvents()
+        Assert.Null(escaped)
     End Sub
 End Class
