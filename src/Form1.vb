@@ -1,7 +1,7 @@
 Public Class Form1
     Public Empfangen As Integer
     Public EmpfangenText As Byte
-    Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal ex As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
+    Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
 
         Try
             Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Start))
@@ -15,10 +15,10 @@ Public Class Form1
                                                      EmpfangenText = wert
                                                  End Sub))
             Loop While SerialPort1.BytesToRead > 0
-        Catch ex1 As TimeoutException
+        Catch ex As TimeoutException
             Me.BeginInvoke(New MethodInvoker(AddressOf ErrorProvider1.Clear))
             Me.BeginInvoke(New MethodInvoker(AddressOf Timer1.Stop))
-        Catch ex2 As InvalidOperationException
+        Catch ex As InvalidOperationException
             ' The port or the window was closed while the event was under way.
         End Try
 
